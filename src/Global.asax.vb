@@ -1,0 +1,5 @@
+Namespace ASP
+    Public Class GlobalParam
+        Inherits System.Web.HttpApplication
+    End Class
+End Namespace
