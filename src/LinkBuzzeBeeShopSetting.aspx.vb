@@ -36,7 +36,7 @@ Partial Public Class LinkOtherSystem_LinkBuzzeBeeShopSetting
 
                 End If
             Catch ex As Exception
-
+                dvErrorMsg.InnerHtml = ex.ToString()
             End Try
         End If
     End Sub

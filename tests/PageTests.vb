@@ -46,6 +46,16 @@ Public Class PageTests
     End Sub
 
     <Fact>
+    Public Sub OpenShowsLoadError()
+        Execute("RENAME TABLE BuzzeBeeShopConfig TO BuzzeBeeShopConfigOff")
+        Try
+            Assert.Contains("<div id=""dvErrorMsg"">MySql.Data.MySqlClient.MySqlException", objClient.GetStringAsync(strUrl).Result)
+        Finally
+            Execute("RENAME TABLE BuzzeBeeShopConfigOff TO BuzzeBeeShopConfig")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SaveStoresTypedBranchIDs()
         Dim strPage As String = Save("txtShopBranch_1", "B'1\x", "txtShopBranch_2", "NEW2")
         Assert.Equal("B'1\x", Execute("SELECT BuzzeBee_BranchID FROM BuzzeBeeShopConfig WHERE ProductLevelID = 1 AND UpdateDate IS NOT NULL"))
